@@ -12,6 +12,7 @@ Namespace ASP
     ''' </summary>
     Public Class emr_doctemplatemapping_aspx
         Inherits Global.EMR_DocTemplateMapping
+        Implements System.Web.SessionState.IRequiresSessionState
 
         ''' <summary>
         ''' Shared across all instances. The dependency list is built on the first construction and
