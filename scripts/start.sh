@@ -30,7 +30,7 @@ cp -r src/img "$SITE/"
 # The servers; ones this script started before for $DB are stopped first
 bash scripts/stop.sh "$DB"
 mkdir -p "$RUN/tmp" "$RUN/nginx"
-TMPDIR=$RUN/tmp MONO_IOMAP=all nohup fastcgi-mono-server4 /applications=/:"$SITE"/ /socket=tcp:127.0.0.1:"$FCGI_PORT" \
+TMPDIR=$RUN/tmp nohup fastcgi-mono-server4 /applications=/:"$SITE"/ /socket=tcp:127.0.0.1:"$FCGI_PORT" \
     >"$RUN/fastcgi.log" 2>&1 </dev/null &
 echo $! >"$RUN/fastcgi.pid"
 cat >"$RUN/nginx/nginx.conf" <<CONF
