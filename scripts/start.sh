@@ -22,10 +22,13 @@ if [ "$(pg "-c \"SELECT 1 FROM pg_database WHERE datname = '$DB'\"")" != 1 ]; th
     [ "${SAMPLE:-1}" = 1 ] && PGPASSWORD=cas psql -v ON_ERROR_STOP=1 -q -h 127.0.0.1 -U cas -d "$DB" -f src/sample.sql
 fi
 
-# The site: bin/, web.config (pointed at $DB) and the static files
+# The site: bin/, web.config (pointed at $DB), the static files and the browser libraries from npm
 dotnet build src/App.vbproj -nologo -v q -o "$SITE/bin"
 sed "s/Database=doctemplate;/Database=$DB;/" src/web.config > "$SITE/web.config"
-cp -r src/img "$SITE/"
+cp -r src/img src/Scripts "$SITE/"
+npm install --no-audit --no-fund --silent
+cp node_modules/jquery/dist/jquery.min.js node_modules/jquery-ui/dist/jquery-ui.min.js "$SITE/Scripts/"
+cp -r node_modules/jquery-ui/dist/themes "$SITE/Scripts/"
 
 # The servers; ones this script started before for $DB are stopped first
 bash scripts/stop.sh "$DB"
@@ -59,8 +62,9 @@ CONF
 nginx -c "$RUN/nginx/nginx.conf" -e "$RUN/nginx/error.log"
 
 URL=http://127.0.0.1:$PORT/EMR/DocTemplateMapping.aspx
-for _ in $(seq 1 60); do
-    curl -s -o /dev/null "http://127.0.0.1:$PORT/Login.aspx" && break
+for i in $(seq 1 60); do
+    curl -sf -o /dev/null "http://127.0.0.1:$PORT/Login.aspx" && break
+    [ "$i" = 60 ] && { echo "The site did not answer; see $RUN/fastcgi.log" >&2; exit 1; }
     sleep 1
 done
 echo "$URL"

@@ -101,6 +101,13 @@ Public Class Seeded
                          "a", DoctorA, "beta", Beta, "gamma", Gamma, "grp", Grp, "t1", T1, "t2", T2)
     End Sub
 
+    ''' <summary>
+    ''' How the page shows the name of doctor A ("a") or B ("b"): in proper case.
+    ''' </summary>
+    Public Function ShownName(ByVal letter As String) As String
+        Return "Doctor " & UCase(Key(0)) & Key.Substring(1) & letter
+    End Function
+
     Private Function Template(ByVal name As String, ByVal type As String) As Integer
         Return PageClient.Query("INSERT INTO templates (tmn_name, ttn_code) VALUES (@n, @t) RETURNING tmn_slno", "n", name, "t", type).Rows(0)(0)
     End Function

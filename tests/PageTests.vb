@@ -23,7 +23,7 @@ Public Class PageTests
     Public Sub OpenSignedInShowsDoctorAndEmptyGrid_OtherwiseSendsToSignIn()
         Dim client As PageClient = SignedIn()
         Assert.Contains(">Doctor wise Template</label>", client.Html)
-        Assert.Contains("value=""Doctor " & UCase(_seed.Key(0)) & _seed.Key.Substring(1) & "a""", client.Html)
+        Assert.Contains("value=""" & _seed.ShownName("a") & """", client.Html)
         Assert.Contains("id=""hidDoctor"" type=""hidden"" value=""" & _seed.DoctorA & """", client.Html)
         Assert.Contains(">Template Name</th>", client.Html)
         Assert.Empty(client.GridRows())
@@ -103,5 +103,13 @@ Public Class PageTests
         Assert.Contains("ShowError('Error','Failed to Save Doctor Mapping.');", client.Post("btSave", fields, "Save Favourites [Alt+S]"))
         Dim log As String = String.Join("", Directory.GetFiles(Environment.GetEnvironmentVariable("LOG_FOLDER")).Select(AddressOf File.ReadAllText))
         Assert.Matches("\d{4}-\d\d-\d\d \d\d:\d\d:\d\d Method : SaveMapping , Exception: .*not-a-number" & _seed.Key, log)
+    End Sub
+
+    <Fact>
+    Public Sub LookupOffersDoctorsAndTypesMatchingWhatIsTyped()
+        Dim http As New Net.Http.HttpClient()
+        Dim lookup As String = PageClient.SiteUrl & "/EMR/DocTemplateLookup.ashx?what="
+        Assert.Equal("[{""label"":""" & _seed.ShownName("b") & """,""value"":""" & _seed.DoctorB & """}]", http.GetStringAsync(lookup & "doctor&term=" & _seed.Key & "b").Result)
+        Assert.Equal("[{""label"":""Type " & _seed.T2 & """,""value"":""" & _seed.T2 & """}]", http.GetStringAsync(lookup & "type&term=" & _seed.Key & "2").Result)
     End Sub
 End Class

@@ -825,7 +825,7 @@ Namespace ASP
         End Sub
 
         Private Sub __Render__control1(__w As HtmlTextWriter, parameterContainer As Control)
-            __w.Write("<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01 Transitional//EN"" ""http://www.w3.org/TR/html4/Loose.dtd"">" & vbCrLf & vbCrLf & "<html>" & vbCrLf & "<head>" & vbCrLf & "    <title>Doctor Wise Template Favourites</title>" & vbCrLf & "</head>" & vbCrLf)
+            __w.Write("<!DOCTYPE HTML PUBLIC ""-//W3C//DTD HTML 4.01 Transitional//EN"" ""http://www.w3.org/TR/html4/Loose.dtd"">" & vbCrLf & vbCrLf & "<html>" & vbCrLf & "<head>" & vbCrLf & "    <title>Doctor Wise Template Favourites</title>" & vbCrLf & "    <link rel=""stylesheet"" href=""../Scripts/themes/base/jquery-ui.min.css"" />" & vbCrLf & "    <script src=""../Scripts/jquery.min.js""></script>" & vbCrLf & "    <script src=""../Scripts/jquery-ui.min.js""></script>" & vbCrLf & "    <script src=""../Scripts/DocTemplateMapping.js""></script>" & vbCrLf & "</head>" & vbCrLf)
             ' Reads "Module" from the combined request collections and HTML-encodes it. When it is
             ' absent, nothing is written.
             __w.Write(Server.HtmlEncode(Request("Module")))
