@@ -19,6 +19,16 @@ Public Class PageTests
             {"txttemplateType", "Type"}, {"hidtemplatetype", type}, {"hdnttncode", type}}
     End Function
 
+    ''' <summary>
+    ''' Shows type T1's single templates, then saves with one posted field set as given.
+    ''' </summary>
+    Private Function ShowThenSave(ByVal client As PageClient, ByVal field As String, ByVal value As String) As String
+        client.Post("btnViewFavourites", ShowFields("S", _seed.T1))
+        Dim fields As Dictionary(Of String, String) = ShowFields("S", _seed.T1)
+        fields(field) = value
+        Return client.Post("btSave", fields, "Save Favourites [Alt+S]")
+    End Function
+
     <Fact>
     Public Sub OpenSignedInShowsDoctorAndEmptyGrid_OtherwiseSendsToSignIn()
         Dim client As PageClient = SignedIn()
@@ -50,10 +60,7 @@ Public Class PageTests
     <Fact>
     Public Sub SaveStoresTicksAndShowsThemAgain()
         Dim client As PageClient = SignedIn()
-        client.Post("btnViewFavourites", ShowFields("S", _seed.T1))
-        Dim fields As Dictionary(Of String, String) = ShowFields("S", _seed.T1)
-        fields("grdtemplate$ctl02$chkMark") = "on"
-        Dim answer As String = client.Post("btSave", fields, "Save Favourites [Alt+S]")
+        Dim answer As String = ShowThenSave(client, "grdtemplate$ctl02$chkMark", "on")
 
         Assert.Contains("ShowSuccess();", answer)
         Assert.Equal(New Dictionary(Of String, Boolean) From {{"Alpha", True}, {"Beta", False}}, client.GridRows())
@@ -96,11 +103,8 @@ Public Class PageTests
 
     <Fact>
     Public Sub FailureInHandlerIsLoggedAndReported()
-        Dim client As PageClient = SignedIn()
-        client.Post("btnViewFavourites", ShowFields("S", _seed.T1))
-        Dim fields As Dictionary(Of String, String) = ShowFields("S", _seed.T1)
-        fields("grdtemplate$ctl02$hidtempcode") = "not-a-number" & _seed.Key
-        Assert.Contains("ShowError('Error','Failed to Save Doctor Mapping.');", client.Post("btSave", fields, "Save Favourites [Alt+S]"))
+        Dim answer As String = ShowThenSave(SignedIn(), "grdtemplate$ctl02$hidtempcode", "not-a-number" & _seed.Key)
+        Assert.Contains("ShowError('Error','Failed to Save Doctor Mapping.');", answer)
         Dim log As String = String.Join("", Directory.GetFiles(Environment.GetEnvironmentVariable("LOG_FOLDER")).Select(AddressOf File.ReadAllText))
         Assert.Matches("\d{4}-\d\d-\d\d \d\d:\d\d:\d\d Method : SaveMapping , Exception: .*not-a-number" & _seed.Key, log)
     End Sub
