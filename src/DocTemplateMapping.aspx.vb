@@ -165,7 +165,9 @@ Partial Public Class EMR_DocTemplateMapping
 
             If temap.Save(datatemp, tempParam, "SAVE") = True Then
                 RunScript("ShowSuccess();")
-
+            Else
+                RunScript("ShowError('Error','Failed to Save Doctor Mapping.');")
+                Return False
             End If
 
             Return True
@@ -267,8 +269,7 @@ Partial Public Class EMR_DocTemplateMapping
             Next
             tmplistdto.Do_Code = hidCopyDocTo.Value
             tmplistdto.US_Code = Session("UserCode")
-            objDocMaping.Save(lstTemplatelistdto, tmplistdto, "COPY")
-            Return True
+            Return objDocMaping.Save(lstTemplatelistdto, tmplistdto, "COPY")
         Catch ex As Exception
             Dim objGenFun As New GenFunction
             objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
