@@ -1,9 +1,8 @@
-Imports System.Configuration
 Imports System.Data
 Imports System.Net
 Imports System.Net.Http
 Imports System.Text.RegularExpressions
-Imports Npgsql
+Imports Cylaza.Sysatro.CAS.Core
 
 ''' <summary>
 ''' Drives the running page as a browser does: the session cookie, the page's hidden state and
@@ -67,20 +66,6 @@ Public Class PageClient
         Return rows
     End Function
 
-    ''' <summary>
-    ''' Runs SQL on the test database, the values given as name/value pairs.
-    ''' </summary>
-    Public Shared Function Query(ByVal sql As String, ByVal ParamArray nameValues As Object()) As DataTable
-        Using connection As New NpgsqlConnection(ConfigurationManager.ConnectionStrings("CAS").ConnectionString), command As New NpgsqlCommand(sql, connection)
-            connection.Open()
-            For i As Integer = 0 To nameValues.Length - 1 Step 2
-                command.Parameters.AddWithValue(nameValues(i), nameValues(i + 1))
-            Next
-            Dim table As New DataTable
-            table.Load(command.ExecuteReader())
-            Return table
-        End Using
-    End Function
 End Class
 
 ''' <summary>
@@ -93,12 +78,12 @@ Public Class Seeded
     Public ReadOnly Alpha, Beta, Gamma, Grp As Integer
 
     Public Sub New()
-        PageClient.Query("INSERT INTO doctors VALUES (@a, 'DOCTOR ' || @a), (@b, 'DOCTOR ' || @b); INSERT INTO template_types VALUES (@t1, 'Type ' || @t1), (@t2, 'Type ' || @t2)",
-                         "a", DoctorA, "b", DoctorB, "t1", T1, "t2", T2)
+        SqlHelper.GetDataTable("INSERT INTO doctors VALUES (@a, 'DOCTOR ' || @a), (@b, 'DOCTOR ' || @b); INSERT INTO template_types VALUES (@t1, 'Type ' || @t1), (@t2, 'Type ' || @t2)",
+                               "a", DoctorA, "b", DoctorB, "t1", T1, "t2", T2)
         Alpha = Template("Alpha", T1) : Beta = Template("Beta", T1) : Gamma = Template("Gamma", T2)
-        Grp = PageClient.Query("INSERT INTO template_groups (tgn_name, ttn_code) VALUES ('Grp', @t) RETURNING tgn_slno", "t", T1).Rows(0)(0)
-        PageClient.Query("INSERT INTO doctor_favourites (docode, tmn_slno, ttn_code) VALUES (@a, @beta, @t1), (@a, @gamma, @t2); INSERT INTO doctor_favourites (docode, tgn_slno, ttn_code) VALUES (@a, @grp, @t1)",
-                         "a", DoctorA, "beta", Beta, "gamma", Gamma, "grp", Grp, "t1", T1, "t2", T2)
+        Grp = SqlHelper.GetDataTable("INSERT INTO template_groups (tgn_name, ttn_code) VALUES ('Grp', @t) RETURNING tgn_slno", "t", T1).Rows(0)(0)
+        SqlHelper.GetDataTable("INSERT INTO doctor_favourites (docode, tmn_slno, ttn_code) VALUES (@a, @beta, @t1), (@a, @gamma, @t2); INSERT INTO doctor_favourites (docode, tgn_slno, ttn_code) VALUES (@a, @grp, @t1)",
+                               "a", DoctorA, "beta", Beta, "gamma", Gamma, "grp", Grp, "t1", T1, "t2", T2)
     End Sub
 
     ''' <summary>
@@ -109,14 +94,14 @@ Public Class Seeded
     End Function
 
     Private Function Template(ByVal name As String, ByVal type As String) As Integer
-        Return PageClient.Query("INSERT INTO templates (tmn_name, ttn_code) VALUES (@n, @t) RETURNING tmn_slno", "n", name, "t", type).Rows(0)(0)
+        Return SqlHelper.GetDataTable("INSERT INTO templates (tmn_name, ttn_code) VALUES (@n, @t) RETURNING tmn_slno", "n", name, "t", type).Rows(0)(0)
     End Function
 
     ''' <summary>
     ''' A doctor's favourites as "T:templateno:type" or "G:groupno:type", sorted.
     ''' </summary>
     Public Function Favourites(ByVal doctor As String) As String()
-        Dim rows As DataTable = PageClient.Query("SELECT CASE WHEN tmn_slno IS NULL THEN 'G:' || tgn_slno ELSE 'T:' || tmn_slno END || ':' || ttn_code FROM doctor_favourites WHERE docode = @d ORDER BY 1", "d", doctor)
+        Dim rows As DataTable = SqlHelper.GetDataTable("SELECT CASE WHEN tmn_slno IS NULL THEN 'G:' || tgn_slno ELSE 'T:' || tmn_slno END || ':' || ttn_code FROM doctor_favourites WHERE docode = @d ORDER BY 1", "d", doctor)
         Return rows.Rows.Cast(Of DataRow).Select(Function(r) CStr(r(0))).ToArray()
     End Function
 End Class

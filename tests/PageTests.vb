@@ -1,3 +1,4 @@
+Imports Cylaza.Sysatro.CAS.Core
 Imports System.IO
 Imports System.Net
 Imports Xunit
@@ -65,7 +66,7 @@ Public Class PageTests
         Assert.Contains("ShowSuccess();", answer)
         Assert.Equal(New Dictionary(Of String, Boolean) From {{"Alpha", True}, {"Beta", False}}, client.GridRows())
         Assert.Equal({"G:" & _seed.Grp & ":" & _seed.T1, "T:" & _seed.Alpha & ":" & _seed.T1, "T:" & _seed.Gamma & ":" & _seed.T2}, _seed.Favourites(_seed.DoctorA))
-        Assert.Equal(1, PageClient.Query("SELECT 1 FROM doctor_favourites WHERE tmn_slno = @t AND us_code = 'U1'", "t", _seed.Alpha).Rows.Count)
+        Assert.Equal(1, SqlHelper.GetDataTable("SELECT 1 FROM doctor_favourites WHERE tmn_slno = @t AND us_code = 'U1'", "t", _seed.Alpha).Rows.Count)
     End Sub
 
     <Fact>
