@@ -18,8 +18,7 @@ Partial Public Class EMR_DocTemplateMapping
 #Region "Form Load Events"
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         If Not IsPostBack Then
-            Dim genFun As New GenFunction
-            genFun.CheckSession()
+            _genFun.CheckSession()
             Me.lblTitle.InnerHtml = "Doctor wise Template"
             If Page.IsPostBack = False Then
                 Me.hidDoctor.Value = Session("DoCode")
@@ -74,8 +73,7 @@ Partial Public Class EMR_DocTemplateMapping
             End If
             Return True
         Catch ex As Exception
-            Dim objGenFun As New GenFunction
-            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Load Templates.');")
             Return False
         End Try
@@ -173,8 +171,7 @@ Partial Public Class EMR_DocTemplateMapping
             Return True
 
         Catch ex As Exception
-            Dim objGenFun As New GenFunction
-            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Save Doctor Mapping.');")
             Return False
         End Try
@@ -271,8 +268,7 @@ Partial Public Class EMR_DocTemplateMapping
             tmplistdto.US_Code = Session("UserCode")
             Return objDocMaping.Save(lstTemplatelistdto, tmplistdto, "COPY")
         Catch ex As Exception
-            Dim objGenFun As New GenFunction
-            objGenFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Save Doctor Mapping.');")
             Return False
         End Try
