@@ -24,7 +24,7 @@ Partial Public Class EMR_DocTemplateMapping
                 Me.hidDoctor.Value = Session("DoCode")
                 Dim objCriteria As Criteria
                 Dim objDoctorBLL As DoctorBLL = New DoctorBLL()
-                Dim objDoctorDto As DoctorDto = New DoctorDto()
+                Dim objDoctorDto As DoctorDto
                 objCriteria = New Criteria()
                 objCriteria.Add("DoCode", "=", Session("DoCode"), "")
                 objDoctorDto = objDoctorBLL.Retrieve(objCriteria)(0)
@@ -131,19 +131,16 @@ Partial Public Class EMR_DocTemplateMapping
 #Region "Save Mapping"
     Public Function SaveMapping() As Boolean
         Dim temap As TemplateMappingBLL
-        Dim templatett As DataTable
         Dim tempParam As TemplateMapingDto
         Dim datatemp As List(Of TemplateListDto)
         Dim lstDate As TemplateListDto
         Dim checktemp As HtmlInputCheckBox
         Try
             temap = New TemplateMappingBLL
-            templatett = New DataTable
             datatemp = New List(Of TemplateListDto)
             tempParam = New TemplateMapingDto
             For iR = 0 To Me.grdtemplate.Rows.Count - 1
                 lstDate = New TemplateListDto
-                checktemp = New HtmlInputCheckBox
                 checktemp = grdtemplate.Rows(iR).FindControl("chkMark")
 
 
@@ -250,7 +247,6 @@ Partial Public Class EMR_DocTemplateMapping
         Dim tmplParam As TemplateListDto
         Dim objDocMaping As TemplateMappingBLL
         Try
-            dtgetDocMapping = New DataTable
             lstTemplatelistdto = New List(Of TemplateListDto)
             tmplistdto = New TemplateMapingDto
             objDocMaping = New TemplateMappingBLL
