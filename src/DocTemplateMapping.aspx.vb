@@ -133,14 +133,14 @@ Partial Public Class EMR_DocTemplateMapping
         Dim temap As TemplateMappingBLL
         Dim tempParam As TemplateMapingDto
         Dim datatemp As List(Of TemplateListDto)
-        Dim lstDate As TemplateListDto
+        Dim tmplRow As TemplateListDto
         Dim checktemp As HtmlInputCheckBox
         Try
             temap = New TemplateMappingBLL
             datatemp = New List(Of TemplateListDto)
             tempParam = New TemplateMapingDto
             For iR = 0 To Me.grdtemplate.Rows.Count - 1
-                lstDate = New TemplateListDto
+                tmplRow = New TemplateListDto
                 checktemp = grdtemplate.Rows(iR).FindControl("chkMark")
 
 
@@ -149,13 +149,13 @@ Partial Public Class EMR_DocTemplateMapping
                 tempParam.US_Code = Session("UserCode")
                 tempParam.TTN_CODE = Me.hdnttncode.Value
                 If Me.rbnmapingtype.SelectedValue = "S" Then
-                    lstDate.TMN_SLNO = DirectCast(grdtemplate.Rows(iR).FindControl("hidtempcode"), HtmlInputHidden).Value.Trim
+                    tmplRow.TMN_SLNO = DirectCast(grdtemplate.Rows(iR).FindControl("hidtempcode"), HtmlInputHidden).Value.Trim
                 Else
-                    lstDate.TGN_CODE = DirectCast(grdtemplate.Rows(iR).FindControl("hidtempcode"), HtmlInputHidden).Value.Trim
+                    tmplRow.TGN_CODE = DirectCast(grdtemplate.Rows(iR).FindControl("hidtempcode"), HtmlInputHidden).Value.Trim
                 End If
 
-                lstDate.SelectedFav = IIf(checktemp.Checked = True, "Y", "N")
-                datatemp.Add(lstDate)
+                tmplRow.SelectedFav = IIf(checktemp.Checked = True, "Y", "N")
+                datatemp.Add(tmplRow)
             Next
 
             If temap.Save(datatemp, tempParam, "SAVE") = True Then
@@ -242,27 +242,27 @@ Partial Public Class EMR_DocTemplateMapping
 #Region "Template copy and save"
     Public Function TemplateCopyAndSave() As Boolean
         Dim dtgetDocMapping As DataTable
-        Dim tmplistdto As TemplateMapingDto
+        Dim tmplParam As TemplateMapingDto
         Dim lstTemplatelistdto As List(Of TemplateListDto)
-        Dim tmplParam As TemplateListDto
+        Dim tmplRow As TemplateListDto
         Dim objDocMaping As TemplateMappingBLL
         Try
             lstTemplatelistdto = New List(Of TemplateListDto)
-            tmplistdto = New TemplateMapingDto
+            tmplParam = New TemplateMapingDto
             objDocMaping = New TemplateMappingBLL
             dtgetDocMapping = objDocMaping.GetDocMapforCopy(hidCopyDocFrom.Value)
             For iR = 0 To dtgetDocMapping.Rows.Count - 1
-                tmplParam = New TemplateListDto
-                tmplParam.TGN_CODE = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TGN_SLNO")) = True, "", dtgetDocMapping.Rows(iR)("TGN_SLNO"))
-                tmplParam.TMN_SLNO = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TMN_SLNO")) = True, "", dtgetDocMapping.Rows(iR)("TMN_SLNO"))
-                tmplistdto.TTN_CODE = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TTN_CODE")) = True, "", dtgetDocMapping.Rows(iR)("TTN_CODE"))
-                tmplParam.SelectedFav = "Y"
-                lstTemplatelistdto.Add(tmplParam)
+                tmplRow = New TemplateListDto
+                tmplRow.TGN_CODE = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TGN_SLNO")) = True, "", dtgetDocMapping.Rows(iR)("TGN_SLNO"))
+                tmplRow.TMN_SLNO = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TMN_SLNO")) = True, "", dtgetDocMapping.Rows(iR)("TMN_SLNO"))
+                tmplParam.TTN_CODE = IIf(IsDBNull(dtgetDocMapping.Rows(iR)("TTN_CODE")) = True, "", dtgetDocMapping.Rows(iR)("TTN_CODE"))
+                tmplRow.SelectedFav = "Y"
+                lstTemplatelistdto.Add(tmplRow)
 
             Next
-            tmplistdto.Do_Code = hidCopyDocTo.Value
-            tmplistdto.US_Code = Session("UserCode")
-            Return objDocMaping.Save(lstTemplatelistdto, tmplistdto, "COPY")
+            tmplParam.Do_Code = hidCopyDocTo.Value
+            tmplParam.US_Code = Session("UserCode")
+            Return objDocMaping.Save(lstTemplatelistdto, tmplParam, "COPY")
         Catch ex As Exception
             _genFun.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl, ex, "", "")
             RunScript("ShowError('Error','Failed to Save Doctor Mapping.');")
