@@ -429,7 +429,7 @@ Namespace ASP
             Dim dataContainer As IDataItemContainer = CType(boundCheckBox.BindingContainer, IDataItemContainer)
             ' Any MARK above zero ticks the box. Zero or a negative value leaves it clear. For
             ' example, MARK = 2 gives a ticked row.
-            boundCheckBox.Checked = CBool(IIf(dataContainer.DataItem("MARK") > 0, "true", "false"))
+            boundCheckBox.Checked = dataContainer.DataItem("MARK") > 0
         End Sub
 
         <DebuggerNonUserCode()>
