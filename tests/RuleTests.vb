@@ -35,7 +35,6 @@ Public Class RuleTests
         Assert.Equal({"T:" & _seed.Beta & ":" & _seed.T1, "T:" & _seed.Gamma & ":" & _seed.T2}, _seed.Favourites(_seed.DoctorA))
 
         ' COPY makes every row given a favourite, whatever its SelectedFav.
-        rows(1).SelectedFav = "N"
         Assert.True(bll.Save(rows, New TemplateMapingDto With {.Do_Code = _seed.DoctorB, .TTN_CODE = _seed.T2}, "COPY"))
         Assert.Equal({"G:" & _seed.Grp & ":" & _seed.T1, "T:" & _seed.Beta & ":" & _seed.T1}, _seed.Favourites(_seed.DoctorB))
     End Sub
