@@ -12,7 +12,11 @@ RUN=$ROOT/.run/$DB; SITE=$RUN/site
 bash scripts/install.sh
 
 # The database
-pg_ctlcluster "$(ls /usr/lib/postgresql | sort -n | tail -1)" main start 2>/dev/null || true
+PG=$(ls /usr/lib/postgresql | sort -n | tail -1)
+# A machine restored from a snapshot can keep the socket lock of a server that no longer runs,
+# and the server refuses to start when its PID now names another process.
+pg_ctlcluster "$PG" main status >/dev/null 2>&1 || {
+    rm -f /var/run/postgresql/.s.PGSQL.5432.lock; pg_ctlcluster "$PG" main start; }
 pg() { su postgres -c "psql -v ON_ERROR_STOP=1 -qtA $*"; }
 [ "$(pg "-c \"SELECT 1 FROM pg_roles WHERE rolname = 'cas'\"")" = 1 ] || pg "-c \"CREATE ROLE cas LOGIN PASSWORD 'cas'\""
 [ "${FRESH:-0}" = 1 ] && pg "-c 'DROP DATABASE IF EXISTS $DB WITH (FORCE)'"
